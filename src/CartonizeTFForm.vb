@@ -1,0 +1,3 @@
+Public Class CartonizeTFForm
+
+End Class
