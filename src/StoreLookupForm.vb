@@ -36,7 +36,7 @@ Public Class StoreLookupForm
         dgvStores.MultiSelect = False
     End Sub
 
-    Private Function LoadCsvToDataTable(csvPath As String) As DataTable
+    Friend Shared Function LoadCsvToDataTable(csvPath As String) As DataTable
         Dim dt As New DataTable()
 
         If Not File.Exists(csvPath) Then
