@@ -7,6 +7,7 @@ Public Class AdminTests
     Public Sub ShowsTheSavedPathsAndSavesTheTrimmedDCNumberForTheOpenAdjustmentForm()
         File.WriteAllText("sku_path.txt", " /data/skus.csv " & vbLf)
         File.WriteAllText("store_path.txt", "/data/stores.csv")
+        Global.ICQA.My.Settings.DCNumber = "6001"
         Dim adjustment = Shown(New Global.ICQA.Form1())
         Dim admin = Shown(New Global.ICQA.AdminForm())
         Assert.Equal("Current SKU path: /data/skus.csv", admin.lblPath.Text)
@@ -47,6 +48,8 @@ Public Class AdminTests
 
     <Fact>
     Public Sub DebugPanelSavesBothUrlsTrimmedAndKeepsTheVersion()
+        Global.ICQA.My.Settings.UpdateExeUrl = ""
+        Global.ICQA.My.Settings.LatestVersionUrl = ""
         Dim frm = Shown(New Global.ICQA.frmDebugSettings())
         frm.txtUpdateExeUrl.Text = " http://localhost/ICQA.exe "
         frm.txtLatestVersionUrl.Text = " http://localhost/version.txt "
