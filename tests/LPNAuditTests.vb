@@ -8,12 +8,7 @@ Public Class LPNAuditTests
     Private Function Workbook(name As String, headers() As String, ParamArray rows()() As String) As String
         Dim file = Path.Combine(dir, name)
         Using package As New ExcelPackage()
-            Dim ws = package.Workbook.Worksheets.Add("Sheet1")
-            For Each row In {headers}.Concat(rows).Select(Function(values, index) New With {values, index})
-                For c = 0 To row.values.Length - 1
-                    ws.Cells(row.index + 1, c + 1).Value = row.values(c)
-                Next
-            Next
+            package.Workbook.Worksheets.Add("Sheet1").Cells("A1").LoadFromArrays({headers}.Concat(rows))
             package.SaveAs(New FileInfo(file))
         End Using
         Return file
