@@ -21,15 +21,15 @@ Public Class EditSKUForm
     End Sub
 
     ''' <summary>
-    ''' Writes the header line and every row back to the same path, then reloads an open
-    ''' Adjustment Form so its SKU lookup reads the new list.
+    ''' Writes the header line and every row that holds a value back to the same path, then
+    ''' reloads an open Adjustment Form so its SKU lookup reads the new list.
     ''' </summary>
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         dgvSKUs.EndEdit()
         BindingContext(skuTable).EndCurrentEdit()
         Dim lines As New List(Of String) From {String.Join(",", skuTable.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))}
         For Each row As DataRow In skuTable.Rows
-            lines.Add(String.Join(",", row.ItemArray))
+            If row.ItemArray.Any(Function(v) Convert.ToString(v) <> "") Then lines.Add(String.Join(",", row.ItemArray))
         Next
         File.WriteAllLines(skuPath, lines)
         MessageBox.Show("SKU list saved")

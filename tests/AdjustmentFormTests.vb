@@ -72,7 +72,9 @@ Public Class AdjustmentFormTests
                             Dim edit = DirectCast(f, Global.ICQA.EditSKUForm)
                             Dim grid = edit.dgvSKUs
                             grid.Rows(0).Cells(1).Value = "Big Widget"
-                            DirectCast(grid.DataSource, DataTable).Rows.Add("300", "Gizmo")
+                            Dim table = DirectCast(grid.DataSource, DataTable)
+                            table.Rows.Add("300", "Gizmo")
+                            table.Rows.Add()
                             edit.btnSave.PerformClick()
                         End Sub)
 
