@@ -37,6 +37,7 @@ Public Class AdminForm
         Using ofd As New OpenFileDialog()
             ofd.Filter = "CSV Files (*.csv)|*.csv|All Files (*.*)|*.*"
             ofd.Title = "Select SKU File"
+            ofd.RestoreDirectory = True
             If ofd.ShowDialog() = DialogResult.OK Then
                 System.IO.File.WriteAllText("sku_path.txt", ofd.FileName)
                 lblPath.Text = "Current SKU path: " & ofd.FileName
@@ -49,6 +50,7 @@ Public Class AdminForm
         Using ofd As New OpenFileDialog()
             ofd.Filter = "CSV Files (*.csv)|*.csv|All Files (*.*)|*.*"
             ofd.Title = "Select Store List File"
+            ofd.RestoreDirectory = True
             If ofd.ShowDialog() = DialogResult.OK Then
                 System.IO.File.WriteAllText("store_path.txt", ofd.FileName)
                 lblStorepath.Text = "Current Store List path: " & ofd.FileName

@@ -266,14 +266,13 @@ Public Class LPNAuditForm
         Dim extension = Path.GetExtension(filePath).ToLower()
         Dim fileName = Path.GetFileName(filePath)
         ' The prefix check ignores case, so "olpns_in_pts_bp_x.xlsx" is accepted.
-        If (extension <> ".xlsx" AndAlso extension <> ".xls") _
+        If extension <> ".xlsx" _
            OrElse Not fileName.ToUpper().StartsWith("OLPNS_IN_PTS_BP") Then
-            lblStatus.Text = "Invalid file. Must start with OLPNs_in_PTS_BP and be .xlsx/.xls."
+            lblStatus.Text = "Invalid file. Must start with OLPNs_in_PTS_BP and be .xlsx."
             Exit Sub
         End If
         Try
-            ' A .xls file passes the name check, but EPPlus reads only the .xlsx format, so an
-            ' .xls file ends in the catch below.
+            ' EPPlus reads only the .xlsx format, so the name check accepts no other extension.
             Using package As New ExcelPackage(New FileInfo(filePath))
                 ' Only the first worksheet is read. A workbook with no sheets throws, and the
                 ' catch below handles it.
@@ -428,6 +427,11 @@ Public Class LPNAuditForm
             ' "Not Scanned". The search follows the current grid order, which can change when the
             ' user sorts by a header.
             If dgvLPNs.Rows(i).Cells("LPN").Value.ToString().Equals(lpn, StringComparison.OrdinalIgnoreCase) Then
+                ' A row added for an LPN that is not in the file keeps its "Added LPN" flag.
+                If dgvLPNs.Rows(i).Cells("Scanned").Value.ToString() = "Added LPN" Then
+                    lblStatus.Text = $"LPN {lpn} not found. Already added to list, Check status on WMS"
+                    Return
+                End If
                 dgvLPNs.Rows(i).Cells("Scanned").Value = "Scanned"
                 lblStatus.Text = $"{lpn} marked as Scanned."
                 Return
@@ -516,7 +520,7 @@ Public Class LPNAuditForm
                 Dim fileName = Path.GetFileName(files(0))
                 ' This repeats the name and extension rule from LoadAndShowExcel so that a file
                 ' which would fail shows a no-drop cursor. Dropping runs the same rule again.
-                If (extension = ".xlsx" OrElse extension = ".xls") AndAlso
+                If extension = ".xlsx" AndAlso
                    fileName.ToUpper().StartsWith("OLPNS_IN_PTS_BP") Then
                     e.Effect = DragDropEffects.Copy
                 Else
@@ -590,8 +594,9 @@ Public Class LPNAuditForm
     'Button to import excel
     Private Sub btnImportExcel_Click(sender As Object, e As EventArgs)
         Using ofd As New OpenFileDialog()
-            ofd.Filter = "Excel Files (*.xlsx;*.xls)|*.xlsx;*.xls"
+            ofd.Filter = "Excel Files (*.xlsx)|*.xlsx"
             ofd.Title = "Import Excel File"
+            ofd.RestoreDirectory = True
             ' The dialog filter checks only the extension. The "OLPNs_in_PTS_BP" name prefix is
             ' enforced in LoadAndShowExcel.
             If ofd.ShowDialog() = DialogResult.OK Then

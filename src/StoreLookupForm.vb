@@ -45,10 +45,10 @@ Public Class StoreLookupForm
         End If
 
         Dim lines() As String = File.ReadAllLines(csvPath)
-        ' Blank lines are dropped first, so the first non-blank line is the header; fewer than two
-        ' lines gives a table with no columns.
+        ' Blank lines are dropped first, so the first non-blank line is the header; a header alone
+        ' gives a table with columns and no rows, and no line at all a table with no columns.
         Dim dataLines() As String = lines.Where(Function(line) Not String.IsNullOrWhiteSpace(line)).ToArray()
-        If dataLines.Length < 2 Then Return dt
+        If dataLines.Length < 1 Then Return dt
 
         ' Add columns
         Dim headers() As String = dataLines(0).Split(","c)
@@ -93,8 +93,8 @@ Public Class StoreLookupForm
     End Function
 
     Private Sub FilterData()
-        ' Nothing until Load has read the CSV.
-        If storeTable Is Nothing Then Return
+        ' Nothing until Load has read the CSV, or when the CSV has no header to filter by.
+        If storeTable Is Nothing OrElse storeTable.Columns.Count = 0 Then Return
 
         Dim filter As String = ""
         ' The three filters are joined with AND as substring matches; the bracketed names must

@@ -85,6 +85,14 @@ Public Class AdjustmentFormTests
     End Sub
 
     <Fact>
+    Public Sub ModifySkuKeepsTheHeaderOfAListWithNoRows()
+        File.WriteAllText(skuCsv, "SKU,Description" & vbLf)
+        Dim edit = Shown(New Global.ICQA.EditSKUForm(skuCsv))
+        Run(Sub() edit.btnSave.PerformClick())
+        Assert.Equal({"SKU,Description"}, File.ReadAllLines(skuCsv))
+    End Sub
+
+    <Fact>
     Public Sub ModifySkuWithAMissingListSaysSoAndCloses()
         Dim edit As New Global.ICQA.EditSKUForm(Path.Combine(dir, "gone.csv"))
         Assert.Equal({"CSV file not found: " & Path.Combine(dir, "gone.csv")}, Run(Sub() edit.Show()))

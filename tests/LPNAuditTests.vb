@@ -46,6 +46,7 @@ Public Class LPNAuditTests
         Scan(frm, "p300")
         Scan(frm, "P999")
         Assert.Equal("LPN P999 not found. Added to list, Check status on WMS", Status(frm))
+        Scan(frm, "P999")
         Assert.Equal({"P100:Not Scanned", "P200:Not Scanned", "P300:Scanned", "P999:Added LPN"}, Rows(frm))
 
         GetPrivate(Of Button)(frm, "btnStartAudit").PerformClick()
@@ -66,7 +67,7 @@ Public Class LPNAuditTests
     Public Sub RefusesAnotherFileNameAndASheetWithoutTheMappedHeaders()
         Dim frm = Shown(New Global.ICQA.LPNAuditForm())
         Drop(frm, Workbook("stock.xlsx", Headers, {"S1", "L1", "P100", "8:00", "D1"}))
-        Assert.Equal("Invalid file. Must start with OLPNs_in_PTS_BP and be .xlsx/.xls.", Status(frm))
+        Assert.Equal("Invalid file. Must start with OLPNs_in_PTS_BP and be .xlsx.", Status(frm))
 
         Drop(frm, Workbook("OLPNs_in_PTS_BP_2.xlsx", Headers.Take(4).ToArray(), {"S1", "L1", "P100", "8:00"}))
         Assert.StartsWith("Failed to load Excel", Status(frm))

@@ -26,6 +26,17 @@ Public Class StoreLookupTests
     End Sub
 
     <Fact>
+    Public Sub AListWithOnlyAHeaderOrNoLinesFiltersWithoutFailing()
+        File.WriteAllText("store_path.txt", "stores.csv")
+        For Each content In {"Store Number,Door Number,PTS Location" & vbLf, ""}
+            File.WriteAllText("stores.csv", content)
+            Dim frm = Shown(New Global.ICQA.StoreLookupForm())
+            frm.txtStore.Text = "10"
+            Assert.Empty(Stores(frm))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub WithoutAPathFileSaysSoAndCloses()
         Dim frm As New Global.ICQA.StoreLookupForm()
         Assert.Equal({"Store list file not found. Please set it in the Admin panel."}, Run(Sub() frm.Show()))

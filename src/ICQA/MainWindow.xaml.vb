@@ -369,12 +369,14 @@ Partial Class MainWindow
 
 
     Public Function IsCursorOverWindow(win As Window, screenPos As Drawing.Point) As Boolean
+        ' The cursor position is in device pixels and the window bounds in device-independent units.
+        Dim pos As Point = PresentationSource.FromVisual(win).CompositionTarget.TransformFromDevice.Transform(New Point(screenPos.X, screenPos.Y))
         Dim winLeft = win.Left
         Dim winTop = win.Top
         Dim right = winLeft + win.ActualWidth
         Dim bottom = winTop + win.ActualHeight
-        Return (screenPos.X >= winLeft AndAlso screenPos.X <= right AndAlso
-            screenPos.Y >= winTop AndAlso screenPos.Y <= bottom)
+        Return (pos.X >= winLeft AndAlso pos.X <= right AndAlso
+            pos.Y >= winTop AndAlso pos.Y <= bottom)
     End Function
 
     Public Sub Exit_Click(sender As Object, e As RoutedEventArgs)
@@ -592,7 +594,7 @@ Partial Class MainWindow
     Private Sub MainWindow_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         Try
             If concatenateProcess IsNot Nothing AndAlso Not concatenateProcess.HasExited Then
-                concatenateProcess.Kill()
+                concatenateProcess.CloseMainWindow()
             End If
         Catch ex As Exception
 
@@ -600,7 +602,6 @@ Partial Class MainWindow
     End Sub
 
     Private Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
-        AddHandler Me.Closed, AddressOf MainWindow_Closed
         CheckForUpdates()
     End Sub
 
