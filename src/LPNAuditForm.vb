@@ -5,7 +5,7 @@ Public Class LPNAuditForm
     Inherits Form
 
     ' --- UI Controls ---
-    Private WithEvents btnStartAudit As Button
+    Private WithEvents btnResetAudit As Button
     Private WithEvents btnEndAudit As Button
     Private WithEvents btnImportExcel As Button
     Private WithEvents txtLPNInput As TextBox
@@ -129,7 +129,7 @@ Public Class LPNAuditForm
 
 
         ' Audit Buttons
-        btnStartAudit = New Button With {
+        btnResetAudit = New Button With {
             .Text = "Reset Audit",
             .FlatStyle = FlatStyle.Flat,
             .Location = New Point(280, 140),
@@ -137,9 +137,9 @@ Public Class LPNAuditForm
             .ForeColor = Color.White,
             .BackColor = Color.FromArgb(46, 47, 52)
         }
-        btnStartAudit.FlatAppearance.BorderColor = Color.FromArgb(64, 64, 64)
-        btnStartAudit.FlatAppearance.BorderSize = 1
-        Me.Controls.Add(btnStartAudit)
+        btnResetAudit.FlatAppearance.BorderColor = Color.FromArgb(64, 64, 64)
+        btnResetAudit.FlatAppearance.BorderSize = 1
+        Me.Controls.Add(btnResetAudit)
 
         btnEndAudit = New Button With {
             .Text = "End Audit",
@@ -230,7 +230,7 @@ Public Class LPNAuditForm
         Next
 
         ' Button Handlers
-        AddHandler btnStartAudit.Click, AddressOf btnStartAudit_Click
+        AddHandler btnResetAudit.Click, AddressOf btnResetAudit_Click
         AddHandler btnEndAudit.Click, AddressOf btnEndAudit_Click
 
         ' Real-time audit via TextBox
@@ -301,11 +301,11 @@ Public Class LPNAuditForm
         Dim endRow As Integer = ws.Dimension.End.Row
 
         ' Find header indexes
-        Dim dict As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
+        Dim headerColumns As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
         For column As Integer = startColumn To endColumn
             Dim header As String = ws.Cells(startRow, column).Text.Trim
             ' When two columns share a header, the later column wins.
-            dict(header) = column
+            headerColumns(header) = column
         Next
 
         ' Mapping of excel columns to app display columns
@@ -328,20 +328,20 @@ Public Class LPNAuditForm
         ' Load Rows (LPN column must contain "P")
         lpnIndex.Clear()
         ' Headers are taken from the first used row of the sheet, not always row 1. If any of the
-        ' five mapped headers is missing, dict() throws KeyNotFoundException, and LoadAndShowExcel
-        ' shows it as "Failed to load Excel".
+        ' five mapped headers is missing, headerColumns() throws KeyNotFoundException, and
+        ' LoadAndShowExcel shows it as "Failed to load Excel".
         For row As Integer = startRow + 1 To endRow
-            Dim lpnNbr As String = ws.Cells(row, dict("oLPN Nbr")).Text.Trim
+            Dim lpnNbr As String = ws.Cells(row, headerColumns("oLPN Nbr")).Text.Trim
             ' Rows whose LPN has no "P" in any case are skipped. This includes blank rows, since
             ' an empty LPN holds no "P".
             If Not lpnNbr.ToUpper().Contains("P") Then Continue For
 
             Dim dr As DataRow = dt.NewRow
             dr("LPN") = lpnNbr
-            dr("Store") = ws.Cells(row, dict("Store")).Text.Trim
-            dr("Location") = ws.Cells(row, dict("Location")).Text.Trim
-            dr("Closed") = ws.Cells(row, dict("oLPN Close Time")).Text.Trim
-            dr("Dock Door") = ws.Cells(row, dict("Store Consol Location")).Text.Trim
+            dr("Store") = ws.Cells(row, headerColumns("Store")).Text.Trim
+            dr("Location") = ws.Cells(row, headerColumns("Location")).Text.Trim
+            dr("Closed") = ws.Cells(row, headerColumns("oLPN Close Time")).Text.Trim
+            dr("Dock Door") = ws.Cells(row, headerColumns("Store Consol Location")).Text.Trim
 
             dr("Scanned") = "Not Scanned"
             lpnIndex(lpnNbr) = dt.Rows.Count
@@ -444,7 +444,7 @@ Public Class LPNAuditForm
 
     'Audit buttons
     ' Reset Audit
-    Private Sub btnStartAudit_Click(sender As Object, e As EventArgs)
+    Private Sub btnResetAudit_Click(sender As Object, e As EventArgs)
         If originalLPNTable IsNot Nothing Then
             ' Grid rows are not bound to the table, so a reload from the snapshot throws away
             ' every status change and every added row. The snapshot itself is never changed.

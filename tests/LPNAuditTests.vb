@@ -49,7 +49,7 @@ Public Class LPNAuditTests
         Scan(frm, "P999")
         Assert.Equal({"P100:Not Scanned", "P200:Not Scanned", "P300:Scanned", "P999:Added LPN"}, Rows(frm))
 
-        GetPrivate(Of Button)(frm, "btnStartAudit").PerformClick()
+        GetPrivate(Of Button)(frm, "btnResetAudit").PerformClick()
         Assert.Equal({"P100:Not Scanned", "P200:Not Scanned", "P300:Not Scanned"}, Rows(frm))
 
         Scan(frm, "P200")
