@@ -362,8 +362,7 @@ Partial Class MainWindow
                 End Try
             End If
         End If
-        Dim pp = e.GetPosition(Me)
-        If pp.X <= 4 Then Me.Opacity = 1.0
+        If e.GetPosition(Me).X <= 4 Then Me.Opacity = 1.0
     End Sub
 
 
@@ -449,7 +448,6 @@ Partial Class MainWindow
                 Dim xPos As Integer = CInt(Me.Left)
                 Dim yPos As Integer = CInt(Me.Top)
                 Dim ww As Integer = CInt(Me.ActualWidth)
-                Dim wh As Integer = CInt(Me.ActualHeight)
 
 
                 Dim excelX As Integer
